@@ -5046,6 +5046,7 @@ Public Class DD
         oRow(3) = 321.6
         oRow(4) = "Female"
         oRow(5) = TransDate("09/28/1998")
+        oDataTable.Rows.Add(oRow)
         oRow = Nothing
 
         oRow = oDataTable.NewRow

@@ -48,6 +48,7 @@ Public Class _Default
 
         '========================================================================================
         NoRightClickSilent(Me)
+        FormatControls()
 
         ' Binding and field setup run only on the first request; on postbacks ahMain is not
         ' rebound or renamed here.

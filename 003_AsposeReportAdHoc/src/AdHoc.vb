@@ -145,7 +145,7 @@ Public Class AdHoc
 
             LoadVars()
 
-            nTmp = nCurPage
+            nTmp = CInt(Me.ViewState(Me.ID & "_CurPage"))
             Return nTmp
         End Get
         Set(ByVal Value As Integer)
@@ -2286,8 +2286,8 @@ Public Class AdHoc
 
         If bDynFlt Then
             sWhr = CvtWhrRulesToWhrStr(True)
-            oDV.RowFilter = sWhr
         End If
+        oDV.RowFilter = sWhr
 
         For n = 0 To oDV.Count - 1
             If Not IsDBNull(oDV(n).Item(sFld)) Then
