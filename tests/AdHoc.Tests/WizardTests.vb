@@ -24,6 +24,7 @@ Public Class WizardTests
         Assert.Equal({"First Name", "Last Name", "Gender", "Purchase Date", "Purchase Amount", "First Purchase Date"}, b.Texts("lstAHs1"))
         Assert.Empty(b.Texts("lstAHs2"))
         Assert.Null(b.ButtonText("cmdOut1"))
+        Assert.Contains("id=""cmdShow"" style=""height:24px;width:160px;font-family:Tahoma;font-size:11px;", b.Html)
     End Sub
 
     <Fact>
@@ -180,7 +181,7 @@ Public Class WizardTests
             Assert.Contains("window.open('MsgBox.aspx', 'oMsgBox', 'width=420,height=200", b.Html)
             Dim m As Browser = b.Popup()
             Assert.Equal(oPair.Value, m.Text("lblMsg1") & "|" & m.Field("txtMsg1"))
-            Assert.Contains("self.close();", m.Html)
+            Assert.Contains("value=""Close"" onclick=""self.close();""", m.Html)
         Next
 
         Dim oEmpty As Browser = b.Click("cmdOut3").Popup()
