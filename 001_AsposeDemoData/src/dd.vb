@@ -1,8 +1,8 @@
 ''' <summary>
 ''' Demo data source with no fields of its own. Each call to a LoadData overload builds a fresh
 ''' DataTable from the literals below and hands it over. Callers therefore never share rows between
-''' calls and may change or dispose what they get. The dates are reparsed on every call, so two
-''' calls under different cultures can yield different dates for the same literal.
+''' calls and may change or dispose what they get. The dates are reparsed on every call, month
+''' first whatever the thread culture, so every call yields the same dates.
 ''' </summary>
 Public Class DD
 
@@ -76,8 +76,7 @@ Public Class DD
         ' fixed above.
         oRow(0) = "ARANE"
         oRow(1) = "ASHBERG"
-        ' "08/17/2004" gives 17 August 2004 under either culture: month-first reads it directly,
-        ' and day-first reaches the same date through the swap in TransDate.
+        ' "08/17/2004" gives 17 August 2004 under any culture, since TransDate reads month first.
         oRow(2) = TransDate("08/17/2004")
         ' A Double literal, matching the column type, so the assignment involves no conversion.
         oRow(3) = 400.0
@@ -135,8 +134,7 @@ Public Class DD
         oRow = oDataTable.NewRow
         oRow(0) = "ARORA"
         oRow(1) = "ASHFIELD"
-        ' Both leading fields are 12 or less, so this literal parses without the swap in either
-        ' culture: 11 August 2004 under month-first, 8 November 2004 under day-first.
+        ' Both leading fields are 12 or less; read month first, this is 11 August 2004.
         oRow(2) = TransDate("08/11/2004")
         oRow(3) = 342.45
         oRow(4) = "Female"
@@ -710,8 +708,7 @@ Public Class DD
         oRow(2) = TransDate("08/11/2004")
         oRow(3) = 1349.45
         oRow(4) = "Female"
-        ' The earliest first-purchase date in the shown rows. A day-first culture reaches the same
-        ' 13 August 1970 through the swap, since 13 cannot be a month.
+        ' The earliest first-purchase date in the shown rows: 13 August 1970.
         oRow(5) = TransDate("08/13/1970")
         oDataTable.Rows.Add(oRow)
         oRow = Nothing
@@ -849,8 +846,7 @@ Public Class DD
         oRow = oDataTable.NewRow
         oRow(0) = "ELOTH"
         oRow(1) = "EASTMORE"
-        ' The latest purchase date in the shown rows: 2 September 2004 under month-first. Both
-        ' leading fields are valid months, so a day-first culture reads it as 9 February 2004.
+        ' The latest purchase date in the shown rows: 2 September 2004, under any culture.
         oRow(2) = TransDate("09/02/2004")
         oRow(3) = 517.84
         oRow(4) = "Male"
@@ -1863,8 +1859,7 @@ Public Class DD
         oRow = oDataTable.NewRow
         oRow(0) = "KELWIN"
         oRow(1) = "LONGCOMBE"
-        ' The earliest purchase date in the shown rows: 12 July 2000 under month-first. Both
-        ' leading fields are valid months, so a day-first culture reads it as 7 December 2000.
+        ' The earliest purchase date in the shown rows: 12 July 2000, under any culture.
         oRow(2) = TransDate("07/12/2000")
         oRow(3) = 292.0
         oRow(4) = "Female"
@@ -4510,8 +4505,7 @@ Public Class DD
         oRow = oDataTable.NewRow
         oRow(0) = "VALISSA"
         oRow(1) = "WOODFORD"
-        ' Under a day-first culture, the first parse fails because 16 is not a month. The swap
-        ' then gives 16 December 2003, the same date as under month-first.
+        ' Read month first, this is 16 December 2003 under any culture.
         oRow(2) = TransDate("12/16/2003")
         oRow(3) = 1361.85
         oRow(4) = "Female"
@@ -5146,26 +5140,19 @@ Public Class DD
     End Function
 
     ''' <summary>
-    ''' Turns a date literal into a Date and never throws. It first parses with the current culture.
-    ''' If that fails, it parses the same text with its first two fields swapped. If that also
-    ''' fails, it returns today's date. Every date in the table passes through here, so what each
-    ''' date means depends on the thread culture when LoadData runs.
+    ''' Turns a date literal into a Date and never throws. It first parses month first, with the
+    ''' invariant culture. If that fails, it parses the same text with its first two fields swapped.
+    ''' If that also fails, it returns today's date. Every date in the table passes through here.
     ''' </summary>
     Private Function TransDate(ByVal sDate As String) As Date
         ' Holds the day-first rearrangement. It is built only when the first parse has failed.
         Dim sTemp As String
         ' This Try covers only the direct parse. Any exception it raises, of whatever type, goes
-        ' to the swapped retry and never out to the caller. Under a day-first culture, every
-        ' literal whose day is above 12 costs one caught exception here.
+        ' to the swapped retry and never out to the caller.
         Try
-            ' CType from String to Date parses with the current culture. Under a month-first
-            ' culture, "08/17/2004" becomes 17 August 2004 here. Under a day-first culture the
-            ' same text throws, because 17 is not a month, and the swap below handles it. A
-            ' literal whose first two fields are both 12 or less, such as "08/05/2004", parses
-            ' here without error in either kind of culture: 5 August under month-first, 8 May
-            ' under day-first. For such a literal the swap is never reached, so its meaning
-            ' follows the culture.
-            TransDate = CType(sDate, Date)
+            ' The invariant culture reads month first under any thread culture: "08/17/2004"
+            ' becomes 17 August 2004 and "08/05/2004" 5 August 2004.
+            TransDate = Date.Parse(sDate, System.Globalization.CultureInfo.InvariantCulture)
         Catch
             ' Guards the second parse so that a failure there also ends in a date rather than an
             ' exception.
@@ -5176,10 +5163,9 @@ Public Class DD
                 ' becomes "17/08/2004". Left, Right and Mid do not throw on a shorter string, so a
                 ' literal in another layout gives a garbled sTemp here rather than an error.
                 sTemp = Mid(sDate, 4, 2) & "/" & Left(sDate, 2) & "/" & Right(sDate, 4)
-                ' The rebuilt day-first text parses only where the culture reads day-first, which
-                ' is the case this retry exists for. In a month-first culture, an impossible date
-                ' such as "02/30/2004" fails the first parse, becomes "30/02/2004", fails again
-                ' and ends in the fallback.
+                ' Only text that is no month-first date gets here, and the rebuilt text is parsed
+                ' with the thread culture. An impossible date such as "02/30/2004" fails the first
+                ' parse, becomes "30/02/2004", fails again and ends in the fallback.
                 TransDate = CType(sTemp, Date)
             Catch
                 ' Last resort for text that neither field order can parse. The result is the

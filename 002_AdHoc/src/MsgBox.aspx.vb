@@ -35,7 +35,11 @@ Partial Public Class MsgBox
             txtMsg1.Text = CStr(Session("MsgBox"))
             Call FormatControls()
             Call XLib.AddJavaScriptEvent(cmdMsg1, XLib.JAVASCRIPT_EVENT.ONCLICK, "self.close();")
-            If txtMsg1.Text.Trim = "" Then
+            If txtMsg1.Text.Trim = "" And lblMsg1.Text = "" Then
+                ' Neither message is in Session (they leave it when each request ends), so the
+                ' page closes with no message.
+                Call ClosePage(Me, "", "")
+            ElseIf txtMsg1.Text.Trim = "" Then
                 ' The label's last character is dropped and the rest lowercased, so a label
                 ' "Query:" gives "The query is empty."
                 Call ClosePage(Me, "The " + (Microsoft.VisualBasic.Left(lblMsg1.Text, lblMsg1.Text.Length - 1)).ToLower + " is empty.", "")
@@ -43,6 +47,9 @@ Partial Public Class MsgBox
                 txtMsg1.ForeColor = Yellow
                 Call XLib.SetTimer(Me, 5000)
             End If
+        ElseIf Session("OutputDataTable") Is Nothing Then
+            ' The table was already taken by an earlier export, so there is nothing to export.
+            Call ClosePage(Me, "", "")
         Else
             ' The message keys leave Session when each request ends, so on postback the choice
             ' comes from the text box's posted value; text naming neither export just closes the
@@ -64,7 +71,7 @@ Partial Public Class MsgBox
         Dim stream As MemoryStream
         Dim n As Integer
         ' The table is removed from Session as soon as it is read, so it can be exported once; a
-        ' later request reads Nothing.
+        ' later request finds it gone and only closes the page.
         oTable = CType(Session("OutputDataTable"), DataTable)
         Session.Remove("OutputDataTable")
         oExcel.Worksheets.Add()

@@ -569,8 +569,6 @@ Public Class AdHoc
                         sKey = SetKeyVal(sKey, KeyValType.ORD, nOrdinal)
                     ElseIf nTmp > nCur And nTmp <= nOrdinal And bGreater Then
                         sKey = SetKeyVal(sKey, KeyValType.ORD, nTmp - 1)
-                    ElseIf nTmp > nOrdinal And bGreater Then
-                        sKey = SetKeyVal(sKey, KeyValType.ORD, nTmp + 1)
                     ElseIf nTmp >= nOrdinal And nTmp < nCur And Not bGreater Then
                         sKey = SetKeyVal(sKey, KeyValType.ORD, nTmp + 1)
                     End If
@@ -2841,13 +2839,22 @@ Public Class AdHoc
                 n = n2 + 10
                 sOrd = CType(Right(sSQL, sSQL.Length - n + 1), String)
             Else
-                sWhr = CType(Right(sSQL, sSQL.Length - n), String)
+                sWhr = CType(Right(sSQL, sSQL.Length - n + 1), String)
             End If
 
             sWhr = CType(Mid(sWhr, 2, sWhr.Length - 2), String)
 
         Else
-            sFrm = CType(Right(sSQL, sSQL.Length - n), String)
+            n2 = sSQL.IndexOf(" ORDER BY ", n) + 1
+
+            If n2 > 1 Then
+                sFrm = CType(Mid(sSQL, n, n2 - n), String)
+
+                n = n2 + 10
+                sOrd = CType(Right(sSQL, sSQL.Length - n + 1), String)
+            Else
+                sFrm = CType(Right(sSQL, sSQL.Length - n + 1), String)
+            End If
 
         End If
 
@@ -2864,6 +2871,8 @@ Public Class AdHoc
                         Call ParseOrderByStatement(sOrd, bRaiseErrorIfFieldNotFound, True)
                     End If
                 End If
+            ElseIf Not sOrd = "" Then
+                Call ParseOrderByStatement(sOrd, bRaiseErrorIfFieldNotFound, True)
             End If
         End If
 
@@ -2884,6 +2893,7 @@ Public Class AdHoc
 
         Dim n, n2 As Integer
         Dim sRule As String
+        Dim oErr As Exception
         Dim sFunc As String = CStr(IIf(bInternal, "ParseSQLStatement", "ParseWhereStatement"))
 
         If bDataBound Then
@@ -2906,7 +2916,9 @@ Public Class AdHoc
                         If Not sRule = "" Then
                             oLst4.Items.Add(sRule)
                         ElseIf bRaiseErrorIfFieldNotFound Then
-                            Throw New Exception(sFunc & ": Field not found in current data.")
+                            ' Raised after the loop, since its Catch ends the parsing quietly.
+                            oErr = New Exception(sFunc & ": Field not found in current data.")
+                            Exit Do
                         End If
                         If n2 = sWhere.Length Then
                             Exit Do
@@ -2920,6 +2932,10 @@ Public Class AdHoc
                     Exit Do
                 End Try
             Loop
+
+            If Not oErr Is Nothing Then
+                Throw oErr
+            End If
 
             If Not bInternal Then
                 UpdateSQLWindow()
@@ -2944,7 +2960,6 @@ Public Class AdHoc
 
         Dim sTmp2 As String = sTmp.Replace(cFldDlm1, "")
         sTmp2 = sTmp2.Replace(cFldDlm2, "")
-        sTmp = cFldDlm1 & GetKeyVal(GetKey(sTmp2), KeyValType.FIELD_DISP_NAME) & cFldDlm2
         sWhr = Right(sWhr, sWhr.Length - n).Trim
 
         Dim sSgn As String
@@ -2953,6 +2968,7 @@ Public Class AdHoc
 
         If Not GetKey(sTmp2) = "" Then
 
+            sTmp = cFldDlm1 & GetKeyVal(GetKey(sTmp2), KeyValType.FIELD_DISP_NAME) & cFldDlm2
             Dim sTyp As String = CStr(GetKeyVal(GetKey(sTmp2), KeyValType.FIELD_TYPE))
 
             If InStr(sWhr, " AND ", CompareMethod.Text) > 1 Then
@@ -3003,7 +3019,10 @@ Public Class AdHoc
             If bIsFld2 Then
                 Dim sChkVal1 As String = sWhr.Replace(cFldDlm1, "")
                 sChkVal1 = sChkVal1.Replace(cFldDlm2, "")
-                sChkVal1 = GetKeyVal(GetKey(sChkVal1, True), KeyValType.FIELD_DISP_NAME)
+                If GetKey(sChkVal1) = "" Then
+                    Return ""
+                End If
+                sChkVal1 = GetKeyVal(GetKey(sChkVal1), KeyValType.FIELD_DISP_NAME)
                 sWhr = cFldDlm1 & sChkVal1 & cFldDlm2
             End If
 

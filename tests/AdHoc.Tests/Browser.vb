@@ -111,13 +111,14 @@ Public Class Browser
     Private Sub Load(ByVal oResponse As HttpResponseMessage)
         Response = oResponse
         sUrl = oResponse.RequestMessage.RequestUri.ToString
-        oFields.Clear()
-        oButtons.Clear()
-        oLists.Clear()
+        ' A download leaves the page and its form as they were, as a browser does.
         If oResponse.Content.Headers.ContentType Is Nothing OrElse oResponse.Content.Headers.ContentType.MediaType <> "text/html" Then
             Html = ""
             Exit Sub
         End If
+        oFields.Clear()
+        oButtons.Clear()
+        oLists.Clear()
         Html = Encoding.UTF8.GetString(Bytes)
 
         For Each oInput As Match In Regex.Matches(Html, "<input\b(?:[^>""]|""[^""]*"")*>")

@@ -35,6 +35,9 @@ Public Class ExportTests
             Assert.Equal(CStr(Grayhursts(n)("FName")), oSheet.GetRow(n + 1).GetCell(0).StringCellValue)
             Assert.Equal(CDate(Grayhursts(n)("dtPurchase")), CDate(oSheet.GetRow(n + 1).GetCell(1).DateCellValue))
         Next
+
+        ' The table left the session with the download: the form sent again closes the popup.
+        Assert.Contains("self.close();", m.Post(Nothing).Html)
     End Sub
 
     <Fact>

@@ -46,7 +46,14 @@ Public Class HostTests
         Assert.Equal("Page 1; SELECT [LName], [Sex] FROM [Temp] WHERE (([Sex] = 'Female') AND ([PurchaseAmt] > 300)) ORDER BY [LName] DESC", b.Text("lblOut"))
         Assert.Equal(WizardTests.DemoData.Select("Sex = 'Female' AND PurchaseAmt > 300").Length & " rows, 2 columns", b.Text("lblData"))
 
+        Assert.Equal("Page 1; SELECT [LName] FROM [Purchases]", Host("ParseSQLStatement=SELECT [LName] FROM Purchases").Text("lblOut"))
+        Assert.Equal("Page 1; SELECT [LName] FROM [Temp] ORDER BY [LName] DESC", Host("ParseSQLStatement=SELECT [LName] FROM [Temp] ORDER BY [LName] DESC").Text("lblOut"))
+        Assert.Equal("Page 1; SELECT [LName] FROM [Temp] WHERE (([Sex] = 'Female') AND ([PurchaseAmt] > 300))", Host("ParseSQLStatement=SELECT [LName] FROM [Temp] WHERE (([Sex] = 'Female') AND ([PurchaseAmt] > 300))").Text("lblOut"))
+        Assert.Equal("Page 1; SELECT * FROM [Temp] WHERE (([dtPurchase] > [dtFirstPurchase]))", Host("SetFieldDisplayName=dtFirstPurchase|First Purchase", "ParseWhereStatement=([dtPurchase] > [dtFirstPurchase])").Text("lblOut"))
+
         Assert.Contains("ParseSelectStatement: Field(Nope) not found in current data.", Host("ParseSelectStatement=[Nope]|True").Html)
+        Assert.Contains("ParseWhereStatement: Field not found in current data.", Host("ParseWhereStatement=([Nope] = 'x')|True").Html)
+        Assert.Equal("Page 1; SELECT * FROM [Temp] WHERE (([Sex] = 'Female'))", Host("ParseWhereStatement=([Nope] = 'x') AND ([dtPurchase] > [Nope]) AND ([Sex] = 'Female')").Text("lblOut"))
         Assert.Equal({"dtFirstPurchase", "dtPurchase", "FName", "LName", "PurchaseAmt"}, Host("SetFieldVisibility=Sex|False", "UpdateFieldChanges=").Texts("lstAHs1"))
 
         ' The values offered for a field follow the rules already added, unless DynamicWhereCompiling is off.

@@ -189,6 +189,10 @@ Public Class WizardTests
         Assert.Contains("self.close();", oEmpty.Html)
         b.Choose("lstAHsr1", "Last Name").Click("cmdAHsr1").Choose("lstAHsr2", "Last Name").Click("cmdAHsr10")
         Assert.Equal("[LName] DESC", b.Click("cmdOut3").Popup().Field("txtMsg1"))
+        ' The message left the session once shown: the popup reloaded closes with no message.
+        Dim oReloaded As Browser = b.Click("cmdOut1").Popup().Open("MsgBox.aspx")
+        Assert.Empty(oReloaded.Alerts)
+        Assert.Contains("self.close();", oReloaded.Html)
     End Sub
 
     <Fact>
