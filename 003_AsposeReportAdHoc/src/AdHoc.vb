@@ -620,290 +620,288 @@ Public Class AdHoc
 
 #Region " Protected Methods "
     Protected Overrides Sub CreateChildControls()
-        Dim bo As AdHoc = Me
-
         Me.Controls.Clear()
 
-        bo.oBeta1 = New Label
-        bo.oCmd1 = New Button
-        bo.oCmd2 = New Button
-        bo.oCmd3 = New Button
-        bo.oCmd4 = New Button
-        bo.oCmd5 = New Button
-        bo.oCmd6 = New Button
-        bo.oCmd7 = New Button
-        bo.oCmd8 = New Button
-        bo.oCmd9 = New Button
-        bo.oCmd10 = New Button
-        bo.oCmd11 = New Button
-        bo.oCmd12 = New Button
-        bo.oCmd13 = New Button
-        bo.oCmd14 = New Button
-        bo.oCmd15 = New Button
-        bo.oCmd16 = New Button
-        bo.oCmd17 = New Button
-        bo.oCmd18 = New Button
-        bo.oCmd19 = New Button
-        bo.oCmd20 = New Button
-        bo.oCmd21 = New Button
-        bo.oCmd22 = New Button
-        bo.oCmd23 = New Button
-        bo.oCmd24 = New Button
-        bo.oCmd25 = New Button
-        bo.oCmd26 = New Button
-        bo.oCmd27 = New Button
-        bo.oCmd28 = New Button
-        bo.oCmd29 = New Button
-        bo.oCmd30 = New Button
-        bo.oCmd31 = New Button
-        bo.oCncl = New Button
-        bo.oCnt1 = New Label
-        bo.oDDL1 = New DropDownList
-        bo.oLbl1 = New Label
-        bo.oLbl2 = New Label
-        bo.oLbl3 = New Label
-        bo.oLbl4 = New Label
-        bo.oLbl5 = New Label
-        bo.oLbl6 = New Label
-        bo.oLbl7 = New Label
-        bo.oLst1 = New ListBox
-        bo.oLst2 = New ListBox
-        bo.oLst3 = New ListBox
-        bo.oLst4 = New ListBox
-        bo.oLst5 = New ListBox
-        bo.oLst6 = New ListBox
-        bo.oNav1 = New Button
-        bo.oNav2 = New Button
-        bo.oNavLable1 = New Label
-        bo.oOpt1 = New RadioButtonList
-        bo.oPnl1 = New Panel
-        bo.oPnl2 = New Panel
-        bo.oPnl3 = New Panel
-        bo.oSQL1 = New TextBox
-        bo.oTbl = New HtmlTable
-        bo.oTblC1 = New HtmlTableCell
-        bo.oTblC2 = New HtmlTableCell
-        bo.oTblC3 = New HtmlTableCell
-        bo.oTblC4 = New HtmlTableCell
-        bo.oTblR1 = New HtmlTableRow
-        bo.oTblR2 = New HtmlTableRow
-        bo.oTblR3 = New HtmlTableRow
-        bo.oTxt1 = New TextBox
-        bo.oTxt2 = New TextBox
+        Me.oBeta1 = New Label
+        Me.oCmd1 = New Button
+        Me.oCmd2 = New Button
+        Me.oCmd3 = New Button
+        Me.oCmd4 = New Button
+        Me.oCmd5 = New Button
+        Me.oCmd6 = New Button
+        Me.oCmd7 = New Button
+        Me.oCmd8 = New Button
+        Me.oCmd9 = New Button
+        Me.oCmd10 = New Button
+        Me.oCmd11 = New Button
+        Me.oCmd12 = New Button
+        Me.oCmd13 = New Button
+        Me.oCmd14 = New Button
+        Me.oCmd15 = New Button
+        Me.oCmd16 = New Button
+        Me.oCmd17 = New Button
+        Me.oCmd18 = New Button
+        Me.oCmd19 = New Button
+        Me.oCmd20 = New Button
+        Me.oCmd21 = New Button
+        Me.oCmd22 = New Button
+        Me.oCmd23 = New Button
+        Me.oCmd24 = New Button
+        Me.oCmd25 = New Button
+        Me.oCmd26 = New Button
+        Me.oCmd27 = New Button
+        Me.oCmd28 = New Button
+        Me.oCmd29 = New Button
+        Me.oCmd30 = New Button
+        Me.oCmd31 = New Button
+        Me.oCncl = New Button
+        Me.oCnt1 = New Label
+        Me.oDDL1 = New DropDownList
+        Me.oLbl1 = New Label
+        Me.oLbl2 = New Label
+        Me.oLbl3 = New Label
+        Me.oLbl4 = New Label
+        Me.oLbl5 = New Label
+        Me.oLbl6 = New Label
+        Me.oLbl7 = New Label
+        Me.oLst1 = New ListBox
+        Me.oLst2 = New ListBox
+        Me.oLst3 = New ListBox
+        Me.oLst4 = New ListBox
+        Me.oLst5 = New ListBox
+        Me.oLst6 = New ListBox
+        Me.oNav1 = New Button
+        Me.oNav2 = New Button
+        Me.oNavLable1 = New Label
+        Me.oOpt1 = New RadioButtonList
+        Me.oPnl1 = New Panel
+        Me.oPnl2 = New Panel
+        Me.oPnl3 = New Panel
+        Me.oSQL1 = New TextBox
+        Me.oTbl = New HtmlTable
+        Me.oTblC1 = New HtmlTableCell
+        Me.oTblC2 = New HtmlTableCell
+        Me.oTblC3 = New HtmlTableCell
+        Me.oTblC4 = New HtmlTableCell
+        Me.oTblR1 = New HtmlTableRow
+        Me.oTblR2 = New HtmlTableRow
+        Me.oTblR3 = New HtmlTableRow
+        Me.oTxt1 = New TextBox
+        Me.oTxt2 = New TextBox
 
 #Region " Step 1 "
-        bo.SetBaseAttr(bo.oLbl1, 0, 0, 1010)
-        With bo.oLbl1
+        Me.SetBaseAttr(Me.oLbl1, 0, 0, 1010)
+        With Me.oLbl1
             .ID = "lblAHs1"
             .Text = "Available Fields:"
         End With
 
-        bo.SetBaseAttr(bo.oLst1, 16, 0, 1020)
-        bo.SetHW(bo.oLst1, 304, 168)
-        With bo.oLst1
+        Me.SetBaseAttr(Me.oLst1, 16, 0, 1020)
+        Me.SetHW(Me.oLst1, 304, 168)
+        With Me.oLst1
             .ID = "lstAHs1"
             .Rows = 7
             .Attributes.Add("onDblClick", "document.getElementById('" & Me.ID & "_cmdAHs1').click();")
         End With
 
-        bo.SetBaseAttr(bo.oCmd1, 16, 175, 1030)
-        bo.SetHW(bo.oCmd1, 24, 168)
-        With bo.oCmd1
+        Me.SetBaseAttr(Me.oCmd1, 16, 175, 1030)
+        Me.SetHW(Me.oCmd1, 24, 168)
+        With Me.oCmd1
             .ID = "cmdAHs1"
             .Text = "Add Field >"
         End With
 
-        bo.SetBaseAttr(bo.oCmd2, 42, 175, 1040)
-        bo.SetHW(bo.oCmd2, 24, 168)
-        With bo.oCmd2
+        Me.SetBaseAttr(Me.oCmd2, 42, 175, 1040)
+        Me.SetHW(Me.oCmd2, 24, 168)
+        With Me.oCmd2
             .ID = "cmdAHs2"
             .Text = "Add All Fields >>"
         End With
 
-        bo.SetBaseAttr(bo.oCmd3, 68, 175, 1050)
-        bo.SetHW(bo.oCmd3, 24, 168)
-        With bo.oCmd3
+        Me.SetBaseAttr(Me.oCmd3, 68, 175, 1050)
+        Me.SetHW(Me.oCmd3, 24, 168)
+        With Me.oCmd3
             .ID = "cmdAHs3"
             .Text = "< Remove Field"
         End With
 
-        bo.SetBaseAttr(bo.oCmd4, 94, 175, 1060)
-        bo.SetHW(bo.oCmd4, 24, 168)
-        With bo.oCmd4
+        Me.SetBaseAttr(Me.oCmd4, 94, 175, 1060)
+        Me.SetHW(Me.oCmd4, 24, 168)
+        With Me.oCmd4
             .ID = "cmdAHs4"
             .Text = "<< Remove All Fields"
         End With
 
-        bo.SetBaseAttr(bo.oCmd5, 136, 175, 1070)
-        bo.SetHW(bo.oCmd5, 24, 168)
-        With bo.oCmd5
+        Me.SetBaseAttr(Me.oCmd5, 136, 175, 1070)
+        Me.SetHW(Me.oCmd5, 24, 168)
+        With Me.oCmd5
             .ID = "cmdAHs5"
             .Text = "Move Field Up"
         End With
 
-        bo.SetBaseAttr(bo.oCmd6, 162, 175, 1080)
-        bo.SetHW(bo.oCmd6, 24, 168)
-        With bo.oCmd6
+        Me.SetBaseAttr(Me.oCmd6, 162, 175, 1080)
+        Me.SetHW(Me.oCmd6, 24, 168)
+        With Me.oCmd6
             .ID = "cmdAHs6"
             .Text = "Move Field Top"
         End With
 
-        bo.SetBaseAttr(bo.oCmd7, 188, 175, 1090)
-        bo.SetHW(bo.oCmd7, 24, 168)
-        With bo.oCmd7
+        Me.SetBaseAttr(Me.oCmd7, 188, 175, 1090)
+        Me.SetHW(Me.oCmd7, 24, 168)
+        With Me.oCmd7
             .ID = "cmdAHs7"
             .Text = "Move Field Down"
         End With
 
-        bo.SetHW(bo.oCmd8, 24, 168)
-        bo.SetBaseAttr(bo.oCmd8, 214, 175, 1100)
-        With bo.oCmd8
+        Me.SetHW(Me.oCmd8, 24, 168)
+        Me.SetBaseAttr(Me.oCmd8, 214, 175, 1100)
+        With Me.oCmd8
             .ID = "cmdAHs8"
             .Text = "Move Field Bottom"
         End With
 
-        bo.SetBaseAttr(bo.oLbl2, 0, 352, 1110)
-        With bo.oLbl2
+        Me.SetBaseAttr(Me.oLbl2, 0, 352, 1110)
+        With Me.oLbl2
             .ID = "lblAHs2"
             .Text = "Selected Fields:"
         End With
 
-        bo.SetBaseAttr(bo.oLst2, 16, 352, 1120)
-        bo.SetHW(bo.oLst2, 304, 168)
-        With bo.oLst2
+        Me.SetBaseAttr(Me.oLst2, 16, 352, 1120)
+        Me.SetHW(Me.oLst2, 304, 168)
+        With Me.oLst2
             .ID = "lstAHs2"
             .Rows = 7
             .Attributes.Add("onDblClick", "document.getElementById('" & Me.ID & "_cmdAHs3').click();")
         End With
 
-        AddHandler bo.oCmd1.Click, AddressOf Me.cmdSel1_Click
-        AddHandler bo.oCmd2.Click, AddressOf Me.cmdSel2_Click
-        AddHandler bo.oCmd3.Click, AddressOf Me.cmdSel3_Click
-        AddHandler bo.oCmd4.Click, AddressOf Me.cmdSel4_Click
-        AddHandler bo.oCmd5.Click, AddressOf Me.cmdSel5_Click
-        AddHandler bo.oCmd6.Click, AddressOf Me.cmdSel6_Click
-        AddHandler bo.oCmd7.Click, AddressOf Me.cmdSel7_Click
-        AddHandler bo.oCmd8.Click, AddressOf Me.cmdSel8_Click
+        AddHandler Me.oCmd1.Click, AddressOf Me.cmdSel1_Click
+        AddHandler Me.oCmd2.Click, AddressOf Me.cmdSel2_Click
+        AddHandler Me.oCmd3.Click, AddressOf Me.cmdSel3_Click
+        AddHandler Me.oCmd4.Click, AddressOf Me.cmdSel4_Click
+        AddHandler Me.oCmd5.Click, AddressOf Me.cmdSel5_Click
+        AddHandler Me.oCmd6.Click, AddressOf Me.cmdSel6_Click
+        AddHandler Me.oCmd7.Click, AddressOf Me.cmdSel7_Click
+        AddHandler Me.oCmd8.Click, AddressOf Me.cmdSel8_Click
 
-        bo.SetBaseAttr(bo.oPnl1, 0, 0, 900)
-        bo.SetHW(bo.oPnl1, 328, 528)
-        With bo.oPnl1
+        Me.SetBaseAttr(Me.oPnl1, 0, 0, 900)
+        Me.SetHW(Me.oPnl1, 328, 528)
+        With Me.oPnl1
             .ID = "pnlAH1"
             .Attributes.Item("runat") = "server"
-            .Controls.Add(bo.oLbl1)
-            .Controls.Add(bo.oLst1)
-            .Controls.Add(bo.oCmd1)
-            .Controls.Add(bo.oCmd2)
-            .Controls.Add(bo.oCmd3)
-            .Controls.Add(bo.oCmd4)
-            .Controls.Add(bo.oCmd5)
-            .Controls.Add(bo.oCmd6)
-            .Controls.Add(bo.oCmd7)
-            .Controls.Add(bo.oCmd8)
-            .Controls.Add(bo.oLbl2)
-            .Controls.Add(bo.oLst2)
+            .Controls.Add(Me.oLbl1)
+            .Controls.Add(Me.oLst1)
+            .Controls.Add(Me.oCmd1)
+            .Controls.Add(Me.oCmd2)
+            .Controls.Add(Me.oCmd3)
+            .Controls.Add(Me.oCmd4)
+            .Controls.Add(Me.oCmd5)
+            .Controls.Add(Me.oCmd6)
+            .Controls.Add(Me.oCmd7)
+            .Controls.Add(Me.oCmd8)
+            .Controls.Add(Me.oLbl2)
+            .Controls.Add(Me.oLst2)
             .Visible = True
         End With
 
 #End Region
 
 #Region " Step 2 "
-        bo.SetBaseAttr(bo.oLbl3, 0, 0, 1130)
-        With bo.oLbl3
+        Me.SetBaseAttr(Me.oLbl3, 0, 0, 1130)
+        With Me.oLbl3
             .ID = "lblAHw1"
             .Text = "Available Fields:"
         End With
 
-        bo.SetBaseAttr(bo.oLst3, 16, 0, 1140)
-        bo.SetHW(bo.oLst3, 170, 168)
-        With bo.oLst3
+        Me.SetBaseAttr(Me.oLst3, 16, 0, 1140)
+        Me.SetHW(Me.oLst3, 170, 168)
+        With Me.oLst3
             .ID = "lstAHw1"
             .Rows = 7
             .AutoPostBack = True
         End With
 
-        bo.SetBaseAttr(bo.oCmd9, 16, 176, 1150)
-        bo.SetHW(bo.oCmd9, 24, 168)
-        With bo.oCmd9
+        Me.SetBaseAttr(Me.oCmd9, 16, 176, 1150)
+        Me.SetHW(Me.oCmd9, 24, 168)
+        With Me.oCmd9
             .ID = "cmdAHw1"
             .Text = "Is equal to..."
             .Enabled = False
         End With
 
-        bo.SetBaseAttr(bo.oCmd10, 16, 352, 1160)
-        bo.SetHW(bo.oCmd10, 24, 168)
-        With bo.oCmd10
+        Me.SetBaseAttr(Me.oCmd10, 16, 352, 1160)
+        Me.SetHW(Me.oCmd10, 24, 168)
+        With Me.oCmd10
             .ID = "cmdAHw2"
             .Text = "Is not equal to..."
             .Enabled = False
         End With
 
-        bo.SetBaseAttr(bo.oCmd11, 42, 176, 1170)
-        bo.SetHW(bo.oCmd11, 24, 168)
-        With bo.oCmd11
+        Me.SetBaseAttr(Me.oCmd11, 42, 176, 1170)
+        Me.SetHW(Me.oCmd11, 24, 168)
+        With Me.oCmd11
             .ID = "cmdAHw3"
             .Text = "Is like..."
             .Enabled = False
         End With
 
-        bo.SetBaseAttr(bo.oCmd12, 42, 352, 1180)
-        bo.SetHW(bo.oCmd12, 24, 168)
-        With bo.oCmd12
+        Me.SetBaseAttr(Me.oCmd12, 42, 352, 1180)
+        Me.SetHW(Me.oCmd12, 24, 168)
+        With Me.oCmd12
             .ID = "cmdAHw4"
             .Text = "Is not like..."
             .Enabled = False
         End With
 
-        bo.SetBaseAttr(bo.oCmd13, 68, 176, 1190)
-        bo.SetHW(bo.oCmd13, 24, 168)
-        With bo.oCmd13
+        Me.SetBaseAttr(Me.oCmd13, 68, 176, 1190)
+        Me.SetHW(Me.oCmd13, 24, 168)
+        With Me.oCmd13
             .ID = "cmdAHw5"
             .Text = "Is less than..."
             .Enabled = False
         End With
 
-        bo.SetBaseAttr(bo.oCmd14, 68, 352, 1200)
-        bo.SetHW(bo.oCmd14, 24, 168)
-        With bo.oCmd14
+        Me.SetBaseAttr(Me.oCmd14, 68, 352, 1200)
+        Me.SetHW(Me.oCmd14, 24, 168)
+        With Me.oCmd14
             .ID = "cmdAHw6"
             .Text = "Is less than or equal to..."
             .Enabled = False
         End With
 
-        bo.SetBaseAttr(bo.oCmd15, 94, 176, 1210)
-        bo.SetHW(bo.oCmd15, 24, 168)
-        With bo.oCmd15
+        Me.SetBaseAttr(Me.oCmd15, 94, 176, 1210)
+        Me.SetHW(Me.oCmd15, 24, 168)
+        With Me.oCmd15
             .ID = "cmdAHw7"
             .Text = "Is greater than..."
             .Enabled = False
         End With
 
-        bo.SetBaseAttr(bo.oCmd16, 94, 352, 1220)
-        bo.SetHW(bo.oCmd16, 24, 168)
-        With bo.oCmd16
+        Me.SetBaseAttr(Me.oCmd16, 94, 352, 1220)
+        Me.SetHW(Me.oCmd16, 24, 168)
+        With Me.oCmd16
             .ID = "cmdAHw8"
             .Text = "Is greater than or equal to..."
             .Enabled = False
         End With
 
-        bo.SetBaseAttr(bo.oCmd17, 120, 176, 1210)
-        bo.SetHW(bo.oCmd17, 24, 168)
-        With bo.oCmd17
+        Me.SetBaseAttr(Me.oCmd17, 120, 176, 1210)
+        Me.SetHW(Me.oCmd17, 24, 168)
+        With Me.oCmd17
             .ID = "cmdAHw9"
             .Text = "Is in between..."
             .Enabled = False
         End With
 
-        bo.SetBaseAttr(bo.oCmd18, 120, 352, 1220)
-        bo.SetHW(bo.oCmd18, 24, 168)
-        With bo.oCmd18
+        Me.SetBaseAttr(Me.oCmd18, 120, 352, 1220)
+        Me.SetHW(Me.oCmd18, 24, 168)
+        With Me.oCmd18
             .ID = "cmdAHw10"
             .Text = "Is not in between..."
             .Enabled = False
         End With
 
-        bo.SetBaseAttr(bo.oOpt1, 144, 264, 1230)
-        With bo.oOpt1
+        Me.SetBaseAttr(Me.oOpt1, 144, 264, 1230)
+        With Me.oOpt1
             .ID = "optAHw1"
             .RepeatDirection = RepeatDirection.Horizontal
             .Items.Add(New ListItem("The Value(s)", CStr(0)))
@@ -914,38 +912,38 @@ Public Class AdHoc
             .Enabled = False
         End With
 
-        bo.SetBaseAttr(bo.oTxt1, 176, 176, 1240)
-        bo.SetHW(bo.oTxt1, 0, 152)
-        With bo.oTxt1
+        Me.SetBaseAttr(Me.oTxt1, 176, 176, 1240)
+        Me.SetHW(Me.oTxt1, 0, 152)
+        With Me.oTxt1
             .ID = "txtAHw1"
             .Visible = False
         End With
 
-        bo.SetBaseAttr(bo.oLbl4, 176, 336, 1250)
-        bo.SetHW(bo.oLbl4, 16, 0)
-        With bo.oLbl4
+        Me.SetBaseAttr(Me.oLbl4, 176, 336, 1250)
+        Me.SetHW(Me.oLbl4, 16, 0)
+        With Me.oLbl4
             .ID = "lblAHw2"
             .Text = "AND"
             .Visible = False
         End With
 
-        bo.SetBaseAttr(bo.oTxt2, 176, 368, 1260)
-        bo.SetHW(bo.oTxt2, 0, 152)
-        With bo.oTxt2
+        Me.SetBaseAttr(Me.oTxt2, 176, 368, 1260)
+        Me.SetHW(Me.oTxt2, 0, 152)
+        With Me.oTxt2
             .ID = "txtAHw2"
             .Visible = False
         End With
 
-        bo.SetBaseAttr(bo.oDDL1, 176, 176, 1270)
-        bo.SetHW(bo.oDDL1, 0, 344)
-        With bo.oDDL1
+        Me.SetBaseAttr(Me.oDDL1, 176, 176, 1270)
+        Me.SetHW(Me.oDDL1, 0, 344)
+        With Me.oDDL1
             .ID = "ddlAHw1"
             .Visible = False
         End With
 
-        bo.SetBaseAttr(bo.oLbl5, 200, 0, 1280)
-        bo.SetHW(bo.oLbl5, 20, 520)
-        With bo.oLbl5
+        Me.SetBaseAttr(Me.oLbl5, 200, 0, 1280)
+        Me.SetHW(Me.oLbl5, 20, 520)
+        With Me.oLbl5
             .ID = "lblAHw4"
             .Text = "&nbsp;Filter where ..."
             .BorderColor = Drawing.Color.DarkGray
@@ -955,38 +953,38 @@ Public Class AdHoc
             .Style.Item("BORDER-STYLE") = "inset"
         End With
 
-        bo.SetBaseAttr(bo.oLst4, 228, 0, 1290)
-        bo.SetHW(bo.oLst4, 104, 384)
-        With bo.oLst4
+        Me.SetBaseAttr(Me.oLst4, 228, 0, 1290)
+        Me.SetHW(Me.oLst4, 104, 384)
+        With Me.oLst4
             .ID = "lstAHw2"
             .Rows = 7
             .Style.Item("overflow") = "scroll"
         End With
 
-        bo.SetBaseAttr(bo.oCmd19, 228, 392, 1300)
-        bo.SetHW(bo.oCmd19, 24, 128)
-        With bo.oCmd19
+        Me.SetBaseAttr(Me.oCmd19, 228, 392, 1300)
+        Me.SetHW(Me.oCmd19, 24, 128)
+        With Me.oCmd19
             .ID = "cmdAHw11"
             .Text = "Add Rule"
         End With
 
-        bo.SetBaseAttr(bo.oCmd20, 254, 392, 1310)
-        bo.SetHW(bo.oCmd20, 24, 128)
-        With bo.oCmd20
+        Me.SetBaseAttr(Me.oCmd20, 254, 392, 1310)
+        Me.SetHW(Me.oCmd20, 24, 128)
+        With Me.oCmd20
             .ID = "cmdAHw12"
             .Text = "Clear / Restart"
         End With
 
-        bo.SetBaseAttr(bo.oCmd21, 280, 392, 1320)
-        bo.SetHW(bo.oCmd21, 24, 128)
-        With bo.oCmd21
+        Me.SetBaseAttr(Me.oCmd21, 280, 392, 1320)
+        Me.SetHW(Me.oCmd21, 24, 128)
+        With Me.oCmd21
             .ID = "cmdAHw13"
             .Text = "Delete Rule"
         End With
 
-        bo.SetBaseAttr(bo.oCnt1, 306, 392, 1325)
-        bo.SetHW(bo.oCnt1, 18, 128)
-        With bo.oCnt1
+        Me.SetBaseAttr(Me.oCnt1, 306, 392, 1325)
+        Me.SetHW(Me.oCnt1, 18, 128)
+        With Me.oCnt1
             .ID = "lblAHw5"
             .Text = "0 Matches&nbsp;"
             .BorderColor = Drawing.Color.DarkGray
@@ -998,209 +996,209 @@ Public Class AdHoc
             .Visible = bShowCnt
         End With
 
-        AddHandler bo.oCmd9.Click, AddressOf Me.cmdWhr1_Click
-        AddHandler bo.oCmd10.Click, AddressOf Me.cmdWhr1_Click
-        AddHandler bo.oCmd11.Click, AddressOf Me.cmdWhr1_Click
-        AddHandler bo.oCmd12.Click, AddressOf Me.cmdWhr1_Click
-        AddHandler bo.oCmd13.Click, AddressOf Me.cmdWhr1_Click
-        AddHandler bo.oCmd14.Click, AddressOf Me.cmdWhr1_Click
-        AddHandler bo.oCmd15.Click, AddressOf Me.cmdWhr1_Click
-        AddHandler bo.oCmd16.Click, AddressOf Me.cmdWhr1_Click
-        AddHandler bo.oCmd17.Click, AddressOf Me.cmdWhr1_Click
-        AddHandler bo.oCmd18.Click, AddressOf Me.cmdWhr1_Click
-        AddHandler bo.oCmd19.Click, AddressOf Me.cmdWhr2_Click
-        AddHandler bo.oCmd20.Click, AddressOf Me.cmdWhr3_Click
-        AddHandler bo.oCmd21.Click, AddressOf Me.cmdWhr4_Click
-        AddHandler bo.oLst3.SelectedIndexChanged, AddressOf Me.lstWhr1_SelectedIndexChanged
-        AddHandler bo.oOpt1.SelectedIndexChanged, AddressOf Me.optWhr1_SelectedIndexChanged
+        AddHandler Me.oCmd9.Click, AddressOf Me.cmdWhr1_Click
+        AddHandler Me.oCmd10.Click, AddressOf Me.cmdWhr1_Click
+        AddHandler Me.oCmd11.Click, AddressOf Me.cmdWhr1_Click
+        AddHandler Me.oCmd12.Click, AddressOf Me.cmdWhr1_Click
+        AddHandler Me.oCmd13.Click, AddressOf Me.cmdWhr1_Click
+        AddHandler Me.oCmd14.Click, AddressOf Me.cmdWhr1_Click
+        AddHandler Me.oCmd15.Click, AddressOf Me.cmdWhr1_Click
+        AddHandler Me.oCmd16.Click, AddressOf Me.cmdWhr1_Click
+        AddHandler Me.oCmd17.Click, AddressOf Me.cmdWhr1_Click
+        AddHandler Me.oCmd18.Click, AddressOf Me.cmdWhr1_Click
+        AddHandler Me.oCmd19.Click, AddressOf Me.cmdWhr2_Click
+        AddHandler Me.oCmd20.Click, AddressOf Me.cmdWhr3_Click
+        AddHandler Me.oCmd21.Click, AddressOf Me.cmdWhr4_Click
+        AddHandler Me.oLst3.SelectedIndexChanged, AddressOf Me.lstWhr1_SelectedIndexChanged
+        AddHandler Me.oOpt1.SelectedIndexChanged, AddressOf Me.optWhr1_SelectedIndexChanged
 
-        bo.SetBaseAttr(bo.oPnl2, 0, 0, 910)
-        bo.SetHW(bo.oPnl2, 328, 528)
-        With bo.oPnl2
+        Me.SetBaseAttr(Me.oPnl2, 0, 0, 910)
+        Me.SetHW(Me.oPnl2, 328, 528)
+        With Me.oPnl2
             .ID = "pnlAH2"
             .Attributes.Item("runat") = "server"
-            .Controls.Add(bo.oLbl3)
-            .Controls.Add(bo.oLst3)
-            .Controls.Add(bo.oCmd9)
-            .Controls.Add(bo.oCmd10)
-            .Controls.Add(bo.oCmd11)
-            .Controls.Add(bo.oCmd12)
-            .Controls.Add(bo.oCmd13)
-            .Controls.Add(bo.oCmd14)
-            .Controls.Add(bo.oCmd15)
-            .Controls.Add(bo.oCmd16)
-            .Controls.Add(bo.oCmd17)
-            .Controls.Add(bo.oCmd18)
-            .Controls.Add(bo.oOpt1)
-            .Controls.Add(bo.oTxt1)
-            .Controls.Add(bo.oLbl4)
-            .Controls.Add(bo.oTxt2)
-            .Controls.Add(bo.oDDL1)
-            .Controls.Add(bo.oLbl5)
-            .Controls.Add(bo.oLst4)
-            .Controls.Add(bo.oCmd19)
-            .Controls.Add(bo.oCmd20)
-            .Controls.Add(bo.oCmd21)
-            .Controls.Add(bo.oCnt1)
+            .Controls.Add(Me.oLbl3)
+            .Controls.Add(Me.oLst3)
+            .Controls.Add(Me.oCmd9)
+            .Controls.Add(Me.oCmd10)
+            .Controls.Add(Me.oCmd11)
+            .Controls.Add(Me.oCmd12)
+            .Controls.Add(Me.oCmd13)
+            .Controls.Add(Me.oCmd14)
+            .Controls.Add(Me.oCmd15)
+            .Controls.Add(Me.oCmd16)
+            .Controls.Add(Me.oCmd17)
+            .Controls.Add(Me.oCmd18)
+            .Controls.Add(Me.oOpt1)
+            .Controls.Add(Me.oTxt1)
+            .Controls.Add(Me.oLbl4)
+            .Controls.Add(Me.oTxt2)
+            .Controls.Add(Me.oDDL1)
+            .Controls.Add(Me.oLbl5)
+            .Controls.Add(Me.oLst4)
+            .Controls.Add(Me.oCmd19)
+            .Controls.Add(Me.oCmd20)
+            .Controls.Add(Me.oCmd21)
+            .Controls.Add(Me.oCnt1)
             .Visible = False
         End With
 
 #End Region
 
 #Region " Step 3 "
-        bo.SetBaseAttr(bo.oLbl6, 0, 0, 1330)
-        With bo.oLbl6
+        Me.SetBaseAttr(Me.oLbl6, 0, 0, 1330)
+        With Me.oLbl6
             .ID = "lblAHsr1"
             .Text = "Available Fields:"
         End With
 
-        bo.SetBaseAttr(bo.oLst5, 16, 0, 1340)
-        bo.SetHW(bo.oLst5, 304, 168)
-        With bo.oLst5
+        Me.SetBaseAttr(Me.oLst5, 16, 0, 1340)
+        Me.SetHW(Me.oLst5, 304, 168)
+        With Me.oLst5
             .ID = "lstAHsr1"
             .Rows = 7
             .Attributes.Add("onDblClick", "document.getElementById('" & Me.ID & "_cmdAHsr1').click();")
         End With
 
-        bo.SetBaseAttr(bo.oCmd22, 16, 175, 1350)
-        bo.SetHW(bo.oCmd22, 24, 168)
-        With bo.oCmd22
+        Me.SetBaseAttr(Me.oCmd22, 16, 175, 1350)
+        Me.SetHW(Me.oCmd22, 24, 168)
+        With Me.oCmd22
             .ID = "cmdAHsr1"
             .Text = "Add Field >"
         End With
 
-        bo.SetBaseAttr(bo.oCmd23, 42, 175, 1360)
-        bo.SetHW(bo.oCmd23, 24, 168)
-        With bo.oCmd23
+        Me.SetBaseAttr(Me.oCmd23, 42, 175, 1360)
+        Me.SetHW(Me.oCmd23, 24, 168)
+        With Me.oCmd23
             .ID = "cmdAHsr2"
             .Text = "Add All Fields >>"
         End With
 
-        bo.SetBaseAttr(bo.oCmd24, 68, 175, 1370)
-        bo.SetHW(bo.oCmd24, 24, 168)
-        With bo.oCmd24
+        Me.SetBaseAttr(Me.oCmd24, 68, 175, 1370)
+        Me.SetHW(Me.oCmd24, 24, 168)
+        With Me.oCmd24
             .ID = "cmdAHsr3"
             .Text = "< Remove Field"
         End With
 
-        bo.SetBaseAttr(bo.oCmd25, 94, 175, 1380)
-        bo.SetHW(bo.oCmd25, 24, 168)
-        With bo.oCmd25
+        Me.SetBaseAttr(Me.oCmd25, 94, 175, 1380)
+        Me.SetHW(Me.oCmd25, 24, 168)
+        With Me.oCmd25
             .ID = "cmdAHsr4"
             .Text = "<< Remove All Fields"
         End With
 
-        bo.SetBaseAttr(bo.oCmd26, 136, 175, 1390)
-        bo.SetHW(bo.oCmd26, 24, 168)
-        With bo.oCmd26
+        Me.SetBaseAttr(Me.oCmd26, 136, 175, 1390)
+        Me.SetHW(Me.oCmd26, 24, 168)
+        With Me.oCmd26
             .ID = "cmdAHsr5"
             .Text = "Move Field Up"
         End With
 
-        bo.SetBaseAttr(bo.oCmd27, 162, 175, 1400)
-        bo.SetHW(bo.oCmd27, 24, 168)
-        With bo.oCmd27
+        Me.SetBaseAttr(Me.oCmd27, 162, 175, 1400)
+        Me.SetHW(Me.oCmd27, 24, 168)
+        With Me.oCmd27
             .ID = "cmdAHsr6"
             .Text = "Move Field Top"
         End With
 
-        bo.SetBaseAttr(bo.oCmd28, 188, 175, 1410)
-        bo.SetHW(bo.oCmd28, 24, 168)
-        With bo.oCmd28
+        Me.SetBaseAttr(Me.oCmd28, 188, 175, 1410)
+        Me.SetHW(Me.oCmd28, 24, 168)
+        With Me.oCmd28
             .ID = "cmdAHsr7"
             .Text = "Move Field Down"
         End With
 
-        bo.SetBaseAttr(bo.oCmd29, 214, 175, 1420)
-        bo.SetHW(bo.oCmd29, 24, 168)
-        With bo.oCmd29
+        Me.SetBaseAttr(Me.oCmd29, 214, 175, 1420)
+        Me.SetHW(Me.oCmd29, 24, 168)
+        With Me.oCmd29
             .ID = "cmdAHsr8"
             .Text = "Move Field Bottom"
         End With
 
-        bo.SetBaseAttr(bo.oCmd30, 256, 175, 1425)
-        bo.SetHW(bo.oCmd30, 24, 168)
-        With bo.oCmd30
+        Me.SetBaseAttr(Me.oCmd30, 256, 175, 1425)
+        Me.SetHW(Me.oCmd30, 24, 168)
+        With Me.oCmd30
             .ID = "cmdAHsr9"
             .Text = "Ascending"
         End With
 
-        bo.SetBaseAttr(bo.oCmd31, 282, 175, 1425)
-        bo.SetHW(bo.oCmd31, 24, 168)
-        With bo.oCmd31
+        Me.SetBaseAttr(Me.oCmd31, 282, 175, 1425)
+        Me.SetHW(Me.oCmd31, 24, 168)
+        With Me.oCmd31
             .ID = "cmdAHsr10"
             .Text = "Descending"
         End With
 
-        bo.SetBaseAttr(bo.oLbl7, 0, 352, 1430)
-        With bo.oLbl7
+        Me.SetBaseAttr(Me.oLbl7, 0, 352, 1430)
+        With Me.oLbl7
             .ID = "lblAHsr2"
             .Text = "Selected Fields:"
         End With
 
-        bo.SetBaseAttr(bo.oLst6, 16, 352, 1430)
-        bo.SetHW(bo.oLst6, 304, 168)
-        With bo.oLst6
+        Me.SetBaseAttr(Me.oLst6, 16, 352, 1430)
+        Me.SetHW(Me.oLst6, 304, 168)
+        With Me.oLst6
             .ID = "lstAHsr2"
             .Rows = 7
             .Attributes.Add("onDblClick", "document.getElementById('" & Me.ID & "_cmdAHsr3').click();")
         End With
 
-        AddHandler bo.oCmd22.Click, AddressOf Me.cmdSrt1_Click
-        AddHandler bo.oCmd23.Click, AddressOf Me.cmdSrt2_Click
-        AddHandler bo.oCmd24.Click, AddressOf Me.cmdSrt3_Click
-        AddHandler bo.oCmd25.Click, AddressOf Me.cmdSrt4_Click
-        AddHandler bo.oCmd26.Click, AddressOf Me.cmdSrt5_Click
-        AddHandler bo.oCmd27.Click, AddressOf Me.cmdSrt6_Click
-        AddHandler bo.oCmd28.Click, AddressOf Me.cmdSrt7_Click
-        AddHandler bo.oCmd29.Click, AddressOf Me.cmdSrt8_Click
-        AddHandler bo.oCmd30.Click, AddressOf Me.cmdSrt9_Click
-        AddHandler bo.oCmd31.Click, AddressOf Me.cmdSrt10_Click
+        AddHandler Me.oCmd22.Click, AddressOf Me.cmdSrt1_Click
+        AddHandler Me.oCmd23.Click, AddressOf Me.cmdSrt2_Click
+        AddHandler Me.oCmd24.Click, AddressOf Me.cmdSrt3_Click
+        AddHandler Me.oCmd25.Click, AddressOf Me.cmdSrt4_Click
+        AddHandler Me.oCmd26.Click, AddressOf Me.cmdSrt5_Click
+        AddHandler Me.oCmd27.Click, AddressOf Me.cmdSrt6_Click
+        AddHandler Me.oCmd28.Click, AddressOf Me.cmdSrt7_Click
+        AddHandler Me.oCmd29.Click, AddressOf Me.cmdSrt8_Click
+        AddHandler Me.oCmd30.Click, AddressOf Me.cmdSrt9_Click
+        AddHandler Me.oCmd31.Click, AddressOf Me.cmdSrt10_Click
 
-        bo.SetBaseAttr(bo.oPnl3, 0, 0, 920)
-        bo.SetHW(bo.oPnl3, 328, 528)
-        With bo.oPnl3
+        Me.SetBaseAttr(Me.oPnl3, 0, 0, 920)
+        Me.SetHW(Me.oPnl3, 328, 528)
+        With Me.oPnl3
             .ID = "pnlAH3"
             .Attributes.Item("runat") = "server"
-            .Controls.Add(bo.oLbl6)
-            .Controls.Add(bo.oLst5)
-            .Controls.Add(bo.oCmd22)
-            .Controls.Add(bo.oCmd23)
-            .Controls.Add(bo.oCmd24)
-            .Controls.Add(bo.oCmd25)
-            .Controls.Add(bo.oCmd26)
-            .Controls.Add(bo.oCmd27)
-            .Controls.Add(bo.oCmd28)
-            .Controls.Add(bo.oCmd29)
-            .Controls.Add(bo.oCmd30)
-            .Controls.Add(bo.oCmd31)
-            .Controls.Add(bo.oLbl7)
-            .Controls.Add(bo.oLst6)
+            .Controls.Add(Me.oLbl6)
+            .Controls.Add(Me.oLst5)
+            .Controls.Add(Me.oCmd22)
+            .Controls.Add(Me.oCmd23)
+            .Controls.Add(Me.oCmd24)
+            .Controls.Add(Me.oCmd25)
+            .Controls.Add(Me.oCmd26)
+            .Controls.Add(Me.oCmd27)
+            .Controls.Add(Me.oCmd28)
+            .Controls.Add(Me.oCmd29)
+            .Controls.Add(Me.oCmd30)
+            .Controls.Add(Me.oCmd31)
+            .Controls.Add(Me.oLbl7)
+            .Controls.Add(Me.oLst6)
             .Visible = False
         End With
 
 #End Region
 
 #Region " Paging Cell 1 "
-        With bo.oTblC1
+        With Me.oTblC1
             .ColSpan = 2
             .Height = "330px"
             .Width = "530px"
-            .Controls.Add(bo.oPnl1)
-            .Controls.Add(bo.oPnl2)
-            .Controls.Add(bo.oPnl3)
+            .Controls.Add(Me.oPnl1)
+            .Controls.Add(Me.oPnl2)
+            .Controls.Add(Me.oPnl3)
             .Visible = True
         End With
 
-        With bo.oTblR1
-            .Cells.Add(bo.oTblC1)
+        With Me.oTblR1
+            .Cells.Add(Me.oTblC1)
             .Visible = True
         End With
 #End Region
 
 #Region " Paging Cell 2 "
-        bo.SetHW(bo.oSQL1, 48, 515)
-        With bo.oSQL1
+        Me.SetHW(Me.oSQL1, 48, 515)
+        With Me.oSQL1
             .ID = "txtSQL1"
             .Text = ""
             .Font.Name = "Tahoma"
@@ -1211,22 +1209,22 @@ Public Class AdHoc
             .Visible = True
         End With
 
-        With bo.oTblC2
+        With Me.oTblC2
             .ColSpan = 2
             .Height = "50px"
             .Width = "530px"
             .Controls.Add(New LiteralControl("<span style=""font-family:Tahoma;font-size:11px;"">Current SQL Statement:</span><br>"))
-            .Controls.Add(bo.oSQL1)
+            .Controls.Add(Me.oSQL1)
             .Visible = True
         End With
-        With bo.oTblR2
-            .Cells.Add(bo.oTblC2)
+        With Me.oTblR2
+            .Cells.Add(Me.oTblC2)
             .Visible = bShowSQL
         End With
 #End Region
 
 #Region " Paging Cell 3 - 7  "
-        With bo.oNavLable1
+        With Me.oNavLable1
             .ID = "lblNav1"
             .Text = "Select Fields:"
             .Font.Name = "Tahoma"
@@ -1236,7 +1234,7 @@ Public Class AdHoc
             .Font.Bold = True
             .Visible = True
         End With
-        With bo.oNavLable1
+        With Me.oNavLable1
             .ID = "lblNav1"
             .Text = "Select Fields..."
             .Font.Name = "Tahoma"
@@ -1248,7 +1246,7 @@ Public Class AdHoc
             .Visible = True
         End With
 
-        With bo.oBeta1
+        With Me.oBeta1
             .ID = "lblBeta1"
             .Text = "<span style=""font-size: 25px; font-weight: 700""><font color=""#FF0000"">BETA</font><font color=""#FFFF00"">BETA</font></span>"
             .Font.Name = "Tahoma"
@@ -1260,16 +1258,16 @@ Public Class AdHoc
             .Visible = False
         End With
 
-        With bo.oTblC3
+        With Me.oTblC3
             .Align = "left"
             .Width = "300px"
-            .Controls.Add(bo.oNavLable1)
-            .Controls.Add(bo.oBeta1)
+            .Controls.Add(Me.oNavLable1)
+            .Controls.Add(Me.oBeta1)
             .Visible = True
         End With
 
-        bo.SetHW(bo.oCncl, 24, 62)
-        With bo.oCncl
+        Me.SetHW(Me.oCncl, 24, 62)
+        With Me.oCncl
             .ID = "cmdCncl"
             .Text = "Cancel"
             .Font.Name = "Tahoma"
@@ -1280,8 +1278,8 @@ Public Class AdHoc
             .Enabled = True
             .Attributes.Add("onClick", "return confirm('Are you sure you wish to cancel?');")
         End With
-        bo.SetHW(bo.oNav1, 24, 62)
-        With bo.oNav1
+        Me.SetHW(Me.oNav1, 24, 62)
+        With Me.oNav1
             .ID = "cmdNav1"
             .Text = "<< Back"
             .Font.Name = "Tahoma"
@@ -1291,8 +1289,8 @@ Public Class AdHoc
             .Visible = True
             .Enabled = False
         End With
-        bo.SetHW(bo.oNav2, 24, 62)
-        With bo.oNav2
+        Me.SetHW(Me.oNav2, 24, 62)
+        With Me.oNav2
             .ID = "cmdNav2"
             .Text = "Next >>"
             .Font.Name = "Tahoma"
@@ -1303,36 +1301,36 @@ Public Class AdHoc
             .Enabled = False
         End With
 
-        AddHandler bo.oCncl.Click, AddressOf Me.cmdCncl_Click
-        AddHandler bo.oNav1.Click, AddressOf Me.cmdNav1_Click
-        AddHandler bo.oNav2.Click, AddressOf Me.cmdNav2_Click
+        AddHandler Me.oCncl.Click, AddressOf Me.cmdCncl_Click
+        AddHandler Me.oNav1.Click, AddressOf Me.cmdNav1_Click
+        AddHandler Me.oNav2.Click, AddressOf Me.cmdNav2_Click
 
-        With bo.oTblC4
+        With Me.oTblC4
             .Align = "right"
             .Width = "210px"
-            .Controls.Add(bo.oCncl)
-            .Controls.Add(bo.oNav1)
-            .Controls.Add(bo.oNav2)
+            .Controls.Add(Me.oCncl)
+            .Controls.Add(Me.oNav1)
+            .Controls.Add(Me.oNav2)
             .Visible = True
         End With
 
-        With bo.oTblR3
-            .Cells.Add(bo.oTblC3)
-            .Cells.Add(bo.oTblC4)
+        With Me.oTblR3
+            .Cells.Add(Me.oTblC3)
+            .Cells.Add(Me.oTblC4)
             .Visible = True
         End With
 #End Region
 
 #Region " Add Rows "
-        With bo.oTbl
-            .Rows.Add(bo.oTblR1)
-            .Rows.Add(bo.oTblR2)
-            .Rows.Add(bo.oTblR3)
+        With Me.oTbl
+            .Rows.Add(Me.oTblR1)
+            .Rows.Add(Me.oTblR2)
+            .Rows.Add(Me.oTblR3)
             .Visible = True
         End With
 #End Region
 
-        Me.Controls.Add(bo.oTbl)
+        Me.Controls.Add(Me.oTbl)
 
     End Sub
     Public Overrides Sub DataBind()
