@@ -86,7 +86,7 @@ Partial Public Class MsgBox
                 .AutoFitColumn(CByte(n))
             Next
         End With
-        stream = oExcel.SaveToStream(CType(3, FileFormatType))
+        stream = oExcel.SaveToStream(FileFormatType.Excel97To2003)
         oExcel = Nothing
         Dim binary_data() As Byte = stream.ToArray
         ' Buffered page output and headers are cleared so the response carries only the file
@@ -114,7 +114,7 @@ Partial Public Class MsgBox
         oDocument.MailMerge.Execute(oTable)
         ' Merge fields the table did not fill are removed so they do not remain in the document.
         oDocument.MailMerge.DeleteFields()
-        oDocument.Save(stream, CType(0, SaveFormat))
+        oDocument.Save(stream, SaveFormat.Doc)
         oTable.Dispose()
         oDocument = Nothing
         oWord = Nothing

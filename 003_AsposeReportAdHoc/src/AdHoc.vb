@@ -484,7 +484,7 @@ Public Class AdHoc
         If ValType = KeyValType.ORD Then
             Return CInt(Val(Left(sKey, 3)))
         ElseIf ValType = KeyValType.VISIBLE Then
-            Return CBool(Not Val(Right(sKey, 1)) = 0)
+            Return Not Val(Right(sKey, 1)) = 0
         Else
             Select Case ValType
                 Case KeyValType.FIELD_NAME
@@ -904,9 +904,9 @@ Public Class AdHoc
         With Me.oOpt1
             .ID = "optAHw1"
             .RepeatDirection = RepeatDirection.Horizontal
-            .Items.Add(New ListItem("The Value(s)", CStr(0)))
+            .Items.Add(New ListItem("The Value(s)", "0"))
             .SelectedIndex = -1
-            .Items.Add(New ListItem("Another Field", CStr(1)))
+            .Items.Add(New ListItem("Another Field", "1"))
             .SelectedIndex = 0
             .AutoPostBack = True
             .Enabled = False
@@ -1588,7 +1588,7 @@ Public Class AdHoc
         Dim sTxt As String
 
         If oLst6.SelectedIndex >= 0 Then
-            sTxt = CStr(oLst6.SelectedItem.Text)
+            sTxt = oLst6.SelectedItem.Text
             If Right(sTxt, 5) = " DESC" Then
                 oLst6.SelectedItem.Text = Left(sTxt, sTxt.Length - 5)
                 UpdateSQLWindow()
@@ -1599,7 +1599,7 @@ Public Class AdHoc
         Dim sTxt As String
 
         If oLst6.SelectedIndex >= 0 Then
-            sTxt = CStr(oLst6.SelectedItem.Text)
+            sTxt = oLst6.SelectedItem.Text
             If Not Right(sTxt, 5) = " DESC" Then
                 oLst6.SelectedItem.Text = sTxt & " DESC"
                 UpdateSQLWindow()
@@ -1609,7 +1609,7 @@ Public Class AdHoc
     Private Sub cmdWhr1_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim oCtl As Button
         oCtl = CType(sender, Button)
-        Me.ViewState(Me.ID & "_WhrSign") = "i" & Mid(oCtl.Text, 2, oCtl.Text.ToString.Length - 4)
+        Me.ViewState(Me.ID & "_WhrSign") = "i" & Mid(oCtl.Text, 2, oCtl.Text.Length - 4)
 
         If oCtl.Text.IndexOf("like...") < 0 And oCtl.Text.IndexOf("between...") < 0 Then
             oOpt1.Enabled = True
@@ -2318,8 +2318,8 @@ Public Class AdHoc
                     With oDDL1
                         .Visible = True
                         .Items.Clear()
-                        .Items.Add(New ListItem("No", CStr(0)))
-                        .Items.Add(New ListItem("Yes", CStr(1)))
+                        .Items.Add(New ListItem("No", "0"))
+                        .Items.Add(New ListItem("Yes", "1"))
                     End With
                 Case "S" 'String
                     Dim sRule As String = CStr(Me.ViewState(Me.ID & "_WhrSign"))
@@ -2373,8 +2373,8 @@ Public Class AdHoc
 
         oCmd9.Enabled = True
         oCmd10.Enabled = True
-        oCmd11.Enabled = CBool(sTyp = "S")
-        oCmd12.Enabled = CBool(sTyp = "S")
+        oCmd11.Enabled = sTyp = "S"
+        oCmd12.Enabled = sTyp = "S"
 
         If sTyp = "S" Or sTyp = "B" Then
             oCmd13.Enabled = False
@@ -2820,38 +2820,38 @@ Public Class AdHoc
         n = sSQL.IndexOf(" ") + 1
         n2 = sSQL.IndexOf(" FROM ") + 1
 
-        sSel = CType(Mid(sSQL, n + 1, n2 - n - 1), String)
+        sSel = Mid(sSQL, n + 1, n2 - n - 1)
 
         n = n2 + 6
         n2 = sSQL.IndexOf(" WHERE ", n) + 1
 
         If n2 > 1 Then
-            sFrm = CType(Mid(sSQL, n, n2 - n), String)
+            sFrm = Mid(sSQL, n, n2 - n)
 
             n = n2 + 7
             n2 = sSQL.IndexOf(" ORDER BY ", n) + 1
 
             If n2 > 1 Then
-                sWhr = CType(Mid(sSQL, n, n2 - n), String)
+                sWhr = Mid(sSQL, n, n2 - n)
 
                 n = n2 + 10
-                sOrd = CType(Right(sSQL, sSQL.Length - n + 1), String)
+                sOrd = Right(sSQL, sSQL.Length - n + 1)
             Else
-                sWhr = CType(Right(sSQL, sSQL.Length - n + 1), String)
+                sWhr = Right(sSQL, sSQL.Length - n + 1)
             End If
 
-            sWhr = CType(Mid(sWhr, 2, sWhr.Length - 2), String)
+            sWhr = Mid(sWhr, 2, sWhr.Length - 2)
 
         Else
             n2 = sSQL.IndexOf(" ORDER BY ", n) + 1
 
             If n2 > 1 Then
-                sFrm = CType(Mid(sSQL, n, n2 - n), String)
+                sFrm = Mid(sSQL, n, n2 - n)
 
                 n = n2 + 10
-                sOrd = CType(Right(sSQL, sSQL.Length - n + 1), String)
+                sOrd = Right(sSQL, sSQL.Length - n + 1)
             Else
-                sFrm = CType(Right(sSQL, sSQL.Length - n + 1), String)
+                sFrm = Right(sSQL, sSQL.Length - n + 1)
             End If
 
         End If
