@@ -140,13 +140,11 @@ Public Class AdHoc
     <Browsable(False), Description("Returns the current page of the control")> _
     Public Property CurrentPage() As Integer
         Get
-            Dim nTmp As Integer
             Me.EnsureChildControls()
 
             LoadVars()
 
-            nTmp = CInt(Me.ViewState(Me.ID & "_CurPage"))
-            Return nTmp
+            Return CInt(Me.ViewState(Me.ID & "_CurPage"))
         End Get
         Set(ByVal Value As Integer)
             Me.EnsureChildControls()
@@ -183,10 +181,8 @@ Public Class AdHoc
     <Browsable(False), Description("A count of the records that match the current criteria...")> _
     Public ReadOnly Property FilteredCount() As Long
         Get
-            Dim nFltCnt As Long
             Me.EnsureChildControls()
-            nFltCnt = GetWhereMatchCount
-            Return nFltCnt
+            Return GetWhereMatchCount()
         End Get
     End Property
     <Browsable(False), Description("A DataSet based on the current Ad-Hoc filter...")> _
@@ -2183,7 +2179,6 @@ Public Class AdHoc
         Dim sTyp As String
         Dim sV1 As String
         Dim sV2 As String
-        Dim sRule As String
         Dim nV1 As Double
         Dim nV2 As Double
         Dim dV1 As DateTime
@@ -2239,9 +2234,7 @@ Public Class AdHoc
             sV1 = cStrDlm & cWildCard & oTxt1.Text.Replace(CStr(cStrDlm), cStrDlm & cStrDlm) & cWildCard & cStrDlm
         End If
 
-        sRule = sV1
-
-        Return sRule
+        Return sV1
 
     End Function
     Private Sub LoadFieldsOfType()
