@@ -2478,7 +2478,7 @@ Public Class AdHoc
 
             Dim n As Integer
             Dim sTmp As String
-            Dim sStmp As String
+            Dim sJoin As String
             Dim sFld As String
             Dim sSgn As String
             Dim sVal1 As String
@@ -2520,25 +2520,25 @@ Public Class AdHoc
 
                 If n > 0 Then
                     If bInBrackets Then
-                        sStmp = " OR "
+                        sJoin = " OR "
                     Else
-                        sStmp = " AND "
+                        sJoin = " AND "
                     End If
                 Else
-                    sStmp = ""
+                    sJoin = ""
                 End If
 
                 If bInBrackets And bEndBracket Then
                     bInBrackets = False
-                    sTmp = sStmp & sTmp & ")"
+                    sTmp = sJoin & sTmp & ")"
                 ElseIf Not bInBrackets And bBegBracket Then
                     bInBrackets = True
-                    sTmp = sStmp & "(" & sTmp
+                    sTmp = sJoin & "(" & sTmp
                 ElseIf bInBrackets And Not bBegBracket Then
                     bInBrackets = False
-                    sTmp = sStmp & sTmp & ")"
+                    sTmp = sJoin & sTmp & ")"
                 Else
-                    sTmp = sStmp & sTmp
+                    sTmp = sJoin & sTmp
                 End If
 
                 CvtWhrRulesToWhrStr = CvtWhrRulesToWhrStr & sTmp
@@ -3166,76 +3166,76 @@ Public Class AdHoc
     End Sub
     Private Sub SortListBoxByText(ByRef oLst As ListControl, Optional ByVal bDesc As Boolean = False)
         Dim n As Integer
-        Dim sTxt As New ArrayList
-        Dim sVal As New ArrayList
-        Dim nRow As Integer
+        Dim aTxt As New ArrayList
+        Dim aVal As New ArrayList
+        Dim nStep As Integer
 
-        nRow = CInt(IIf(bDesc, -1, 1))
+        nStep = CInt(IIf(bDesc, -1, 1))
 
         For n = 0 To oLst.Items.Count - 1
-            sTxt.Add(oLst.Items(n).Text)
+            aTxt.Add(oLst.Items(n).Text)
         Next
 
-        sTxt.Sort()
+        aTxt.Sort()
 
-        For n = 0 To sTxt.Count - 1
-            sVal.Add(oLst.Items.FindByText(CType(sTxt(n), String)).Value)
+        For n = 0 To aTxt.Count - 1
+            aVal.Add(oLst.Items.FindByText(CType(aTxt(n), String)).Value)
         Next
 
         oLst.Items.Clear()
 
-        If nRow > 0 Then
-            For n = 0 To sTxt.Count - 1 Step nRow
-                oLst.Items.Add(New ListItem(CStr(sTxt.Item(n)), CStr(sVal.Item(n))))
+        If nStep > 0 Then
+            For n = 0 To aTxt.Count - 1 Step nStep
+                oLst.Items.Add(New ListItem(CStr(aTxt.Item(n)), CStr(aVal.Item(n))))
             Next
         Else
-            For n = sTxt.Count - 1 To 0 Step nRow
-                oLst.Items.Add(New ListItem(CStr(sTxt.Item(n)), CStr(sVal.Item(n))))
+            For n = aTxt.Count - 1 To 0 Step nStep
+                oLst.Items.Add(New ListItem(CStr(aTxt.Item(n)), CStr(aVal.Item(n))))
             Next
         End If
 
-        sTxt.Clear()
-        sVal.Clear()
+        aTxt.Clear()
+        aVal.Clear()
 
-        sTxt = Nothing
-        sVal = Nothing
+        aTxt = Nothing
+        aVal = Nothing
 
     End Sub
     Private Sub SortListBoxByVal(ByRef oLst As ListControl, Optional ByVal bDesc As Boolean = False)
         Dim n As Integer
-        Dim sTxt As New ArrayList
-        Dim sVal As New ArrayList
-        Dim nRow As Integer
+        Dim aTxt As New ArrayList
+        Dim aVal As New ArrayList
+        Dim nStep As Integer
 
-        nRow = CInt(IIf(bDesc, -1, 1))
+        nStep = CInt(IIf(bDesc, -1, 1))
 
         For n = 0 To oLst.Items.Count - 1
-            sVal.Add(oLst.Items(n).Value)
+            aVal.Add(oLst.Items(n).Value)
         Next
 
-        sVal.Sort()
+        aVal.Sort()
 
-        For n = 0 To sVal.Count - 1
-            sTxt.Add(oLst.Items.FindByValue(CType(sVal(n), String)).Text)
+        For n = 0 To aVal.Count - 1
+            aTxt.Add(oLst.Items.FindByValue(CType(aVal(n), String)).Text)
         Next
 
         oLst.Items.Clear()
 
-        If nRow > 0 Then
-            For n = 0 To sVal.Count - 1 Step nRow
-                oLst.Items.Add(New ListItem(CStr(sTxt.Item(n)), CStr(sVal.Item(n))))
+        If nStep > 0 Then
+            For n = 0 To aVal.Count - 1 Step nStep
+                oLst.Items.Add(New ListItem(CStr(aTxt.Item(n)), CStr(aVal.Item(n))))
             Next
         Else
-            For n = sVal.Count - 1 To 0 Step nRow
-                oLst.Items.Add(New ListItem(CStr(sTxt.Item(n)), CStr(sVal.Item(n))))
+            For n = aVal.Count - 1 To 0 Step nStep
+                oLst.Items.Add(New ListItem(CStr(aTxt.Item(n)), CStr(aVal.Item(n))))
             Next
         End If
 
-        sTxt.Clear()
-        sVal.Clear()
+        aTxt.Clear()
+        aVal.Clear()
 
-        sTxt = Nothing
-        sVal = Nothing
+        aTxt = Nothing
+        aVal = Nothing
 
     End Sub
     Private Sub WriteJava(ByRef pgSender As Page, ByVal sJava As String, Optional ByVal sBlockName As String = "CommonJava")
